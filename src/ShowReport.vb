@@ -1,0 +1,78 @@
+Imports CrystalDecisions.CrystalReports.Engine
+Imports CrystalDecisions.Shared
+
+Public Class ShowReport
+    Private cryRpt As New ReportDocument
+    Private cryReport As ReportDocument
+    Private reportPath As String
+    Private Sub Impressao_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        ConfigureCrystalReports()
+        ' Only "Impressora" prints and closes the window. Any other destination leaves the report
+        ' shown in the viewer.
+        Select Case cryDestino
+            Case "Impressora"
+                Try
+                    Dim report As ReportDocument = cryRpt
+                    ' Start and end page 0 print every page. Collation is off.
+                    report.PrintToPrinter(cryCopias, False, 0, 0)
+                    report.Dispose()
+                Catch ex As Exception
+                    MsgBox(ex.Message)
+                End Try
+                Me.Close()
+        End Select
+
+    End Sub
+    Private Sub ConfigureCrystalReports()
+        cryRpt = New ReportDocument
+        Dim tables As CrystalDecisions.CrystalReports.Engine.Tables
+        Dim table As CrystalDecisions.CrystalReports.Engine.Table
+        Dim tableLogOnInfos As New CrystalDecisions.Shared.TableLogOnInfos
+        Dim tableLogOnInfo As New CrystalDecisions.Shared.TableLogOnInfo
+        Dim connectionInfo As New CrystalDecisions.Shared.ConnectionInfo
+        reportPath = "Relatorios\" & cryRelatorio
+        cryRpt.Load(reportPath)
+        cryRpt.PrintOptions.PrinterName = cryPrinterName
+        'Definindo a seleção do relatório para buscar somente o solicitado(selecionado)
+        If crySelecao <> "" Then
+            cryRpt.DataDefinition.RecordSelectionFormula = crySelecao
+        End If
+        'Iniciando a conexão do relatório
+        cryRpt.SetDatabaseLogon("report_user", "<DB_PASSWORD>", "db.example,10433", "tickets_db")
+
+
+        connectionInfo.ServerName = "db.example,10433"
+        connectionInfo.DatabaseName = "tickets_db"
+        connectionInfo.UserID = "report_user"
+        connectionInfo.Password = "<DB_PASSWORD>"
+
+        tables = cryRpt.Database.Tables
+        ' The logon is applied to every table in the layout, so each table reads from the same
+        ' server and database.
+        For Each table In tables
+            Dim tableName As String = table.Name
+
+            tableLogOnInfo = table.LogOnInfo
+            tableLogOnInfo.ConnectionInfo = connectionInfo
+            table.ApplyLogOnInfo(tableLogOnInfo)
+
+        Next
+        Dim formulaFields As CrystalDecisions.CrystalReports.Engine.FormulaFieldDefinitions
+        Dim formula As CrystalDecisions.CrystalReports.Engine.FormulaFieldDefinition
+        formulaFields = cryRpt.DataDefinition.FormulaFields
+        For Each formula In formulaFields
+            ' Formula names are matched ignoring case against the 20 settings slots (0 to 19), and
+            ' the first match wins. Formulas with no match keep the text saved in the layout.
+            For intcoluna = 0 To 19
+                If UCase(formula.Name) = UCase(Formulas.Nome(intcoluna)) Then
+                    formula.Text = Formulas.Descricao(intcoluna)
+                    Exit For
+                End If
+            Next
+        Next
+        Me.cryRelat.ReportSource = cryRpt
+        Me.cryRelat.Refresh()
+
+    End Sub
+
+End Class
