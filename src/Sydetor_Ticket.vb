@@ -141,9 +141,9 @@ Public Class Sydetor_Ticket
             End If
             queryResult = objWMIService.ExecQuery("SELECT * FROM Win32_Printer WHERE " & queryBy)
             For Each varObjResult In queryResult
-                ' This returns the first matching printer's WorkOffline flag. It stays True when
-                ' nothing matches or the query fails, and the error text is left in mensagem.
-                returnValue = varObjResult.WorkOffline()
+                ' The first matching printer is online when its WorkOffline flag is False. It stays
+                ' True when nothing matches or the query fails, and the error text is left in mensagem.
+                returnValue = Not varObjResult.WorkOffline()
                 Exit For
             Next
         Catch err1 As Exception
