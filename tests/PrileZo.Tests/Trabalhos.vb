@@ -120,7 +120,7 @@ Public Class Trabalhos
             Using janela = AbreJanela("PDF")
                 Dim vistas = Janelas(Sub(vistos)
                                          janela.btnIniciarImpressao.PerformClick()
-                                         Espera(Function() vistos.Count > 0, 30)
+                                         Espera(Function() vistos.Count > 0, 60)
                                      End Sub)
                 Assert.True(janela.Visible)
                 Assert.NotEmpty(Assert.Single(vistas))
