@@ -157,8 +157,8 @@ Namespace CrystalDecisions.CrystalReports.Engine
                 Next
             End If
 
-            Dim rows As New List(Of DataRow) From {Nothing}
-            If Database.Tables.Count > 0 AndAlso data(Database.Tables(0).Name).Rows.Count > 0 Then rows = data(Database.Tables(0).Name).Select().ToList()
+            Dim rows = If(Database.Tables.Count > 0, data(Database.Tables(0).Name).Select().ToList(), New List(Of DataRow))
+            If rows.Count = 0 Then rows.Add(Nothing)
             Return rows.Select(Function(row) String.Join(vbCrLf, bodyLines.Select(Function(line) Fill(line, row, data)))).ToList()
         End Function
 
