@@ -2,7 +2,7 @@ Imports CrystalDecisions.CrystalReports.Engine
 Imports CrystalDecisions.Shared
 
 Public Class ShowReport
-    Private cryRpt As New ReportDocument
+    Private cryRpt As ReportDocument
     Private cryReport As ReportDocument
     Private reportPath As String
     Private Sub Impressao_Load(sender As Object, e As EventArgs) Handles MyBase.Load
@@ -38,13 +38,13 @@ Public Class ShowReport
             cryRpt.DataDefinition.RecordSelectionFormula = crySelecao
         End If
         'Iniciando a conexão do relatório
-        cryRpt.SetDatabaseLogon("report_user", "<DB_PASSWORD>", "db.example,10433", "tickets_db")
+        cryRpt.SetDatabaseLogon(ConfigurationManager.AppSettings("RelatorioUsuario"), ConfigurationManager.AppSettings("RelatorioSenha"), "db.example,10433", "tickets_db")
 
 
         connectionInfo.ServerName = "db.example,10433"
         connectionInfo.DatabaseName = "tickets_db"
-        connectionInfo.UserID = "report_user"
-        connectionInfo.Password = "<DB_PASSWORD>"
+        connectionInfo.UserID = ConfigurationManager.AppSettings("RelatorioUsuario")
+        connectionInfo.Password = ConfigurationManager.AppSettings("RelatorioSenha")
 
         tables = cryRpt.Database.Tables
         ' The logon is applied to every table in the layout, so each table reads from the same
@@ -73,6 +73,11 @@ Public Class ShowReport
         Me.cryRelat.ReportSource = cryRpt
         Me.cryRelat.Refresh()
 
+    End Sub
+
+    Private Sub ShowReport_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
+        ' Load opens the report again each time the window is shown, so the closed one is released.
+        cryRpt.Dispose()
     End Sub
 
 End Class

@@ -16,7 +16,7 @@ Public Class Sydetor_Ticket
         Me.lblImpressora.Text = ""
         Dim str As String = ""
 
-        str = "Data Source=sqlserver.example,10433;Initial Catalog=tickets_Sydetor;Persist Security Info=True;User ID=<usuario>;Password=<senha>"
+        str = "Data Source=sqlserver.example,10433;Initial Catalog=tickets_Sydetor;Persist Security Info=True;User ID=" & ConfigurationManager.AppSettings("Usuario") & ";Password=" & ConfigurationManager.AppSettings("Senha")
         connSQL = str
 
         ' Both panels fill the form, and only their Visible flags decide which one shows.
@@ -63,7 +63,7 @@ Public Class Sydetor_Ticket
                     ' Nothing and the formulas become ''.
                     For Each dr As DataRow In ds.Tables(0).Rows
                         Me.SydetorNome = UCase(dr("nome"))
-                        Me.SydetorEndereco = UCase(dr("endereco"))
+                        Me.SydetorEndereco = UCase(dr("endereco").ToString)
                         Me.SydetorLicenca = UCase(dr("licenca"))
 
                     Next
@@ -79,11 +79,11 @@ Public Class Sydetor_Ticket
             crySelecao = "{vw_Sydetor_Entradas.Ticket} = 0"
             cryCopias = 1
             Formulas.Nome(0) = "SydetorNome"
-            Formulas.Descricao(0) = "'" & SydetorNome & "'"
+            Formulas.Descricao(0) = "'" & Replace(SydetorNome, "'", "''") & "'"
             Formulas.Nome(1) = "SydetorEndereco"
-            Formulas.Descricao(1) = "'" & SydetorEndereco & "'"
+            Formulas.Descricao(1) = "'" & Replace(SydetorEndereco, "'", "''") & "'"
             Formulas.Nome(2) = "SydetorLicenca"
-            Formulas.Descricao(2) = "'" & SydetorLicenca & "'"
+            Formulas.Descricao(2) = "'" & Replace(SydetorLicenca, "'", "''") & "'"
 
             If Me.opcLargura58.Checked Then
                 cryRelatorio = "TicketEntrada58.rpt"
@@ -156,10 +156,10 @@ Public Class Sydetor_Ticket
         Cursor = Cursors.WaitCursor
         My.Application.DoEvents()
         ' The timer stays off while tickets print so no tick starts while report dialogs are open
-        ' or the loop is sleeping.
+        ' or the loop is sleeping. It comes back on only if printing wasn't stopped meanwhile.
         Me.BuscaImpressao.Enabled = False
         ImprimeTickets()
-        Me.BuscaImpressao.Enabled = True
+        Me.BuscaImpressao.Enabled = Me.panImpressao.Visible
         Cursor = Cursors.Default
         My.Application.DoEvents()
     End Sub
@@ -172,13 +172,14 @@ Public Class Sydetor_Ticket
         ' The pending list is rebuilt from the database before every print pass.
         ArrumaListas()
 
-        ' Values are wrapped in single quotes so the report formulas read them as string literals.
+        ' Values are wrapped in single quotes, with their own quotes doubled, so the report formulas
+        ' read them as string literals.
         Formulas.Nome(0) = "SydetorNome"
-        Formulas.Descricao(0) = "'" & SydetorNome & "'"
+        Formulas.Descricao(0) = "'" & Replace(SydetorNome, "'", "''") & "'"
         Formulas.Nome(1) = "SydetorEndereco"
-        Formulas.Descricao(1) = "'" & SydetorEndereco & "'"
+        Formulas.Descricao(1) = "'" & Replace(SydetorEndereco, "'", "''") & "'"
         Formulas.Nome(2) = "SydetorLicenca"
-        Formulas.Descricao(2) = "'" & SydetorLicenca & "'"
+        Formulas.Descricao(2) = "'" & Replace(SydetorLicenca, "'", "''") & "'"
 
         cryPrinterName = Me.lblImpressora.Text
         ' Each pending ticket prints two copies; the test ticket prints one.
@@ -311,17 +312,16 @@ Public Class Sydetor_Ticket
     End Sub
 
     Private Sub Executa_SQL(conn_Sql As SqlConnection, cmdSQL As String)
-        ' An Open failure is thrown to the caller, because ERRO is only reset and set after this
-        ' point.
-        If conn_Sql.State <> ConnectionState.Open Then
-            conn_Sql.Open()
-        End If
         Dim Comando_Sql As SqlClient.SqlCommand
         Comando_Sql = New SqlClient.SqlCommand(cmdSQL, conn_Sql)
         ' The timeout is in seconds, so 600 allows ten minutes.
         Comando_Sql.CommandTimeout = 600
+        ' An Open failure is kept in ERRO like a failed command.
         ERRO = ""
         Try
+            If conn_Sql.State <> ConnectionState.Open Then
+                conn_Sql.Open()
+            End If
             Comando_Sql.ExecuteNonQuery()
             conn_Sql.Close()
         Catch ex As Exception

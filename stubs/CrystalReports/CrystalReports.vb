@@ -176,10 +176,15 @@ Namespace CrystalDecisions.CrystalReports.Engine
                 End Function)
         End Function
 
-        ' A quoted string gives its content; any other text stands as it is.
+        ' A quoted string gives its content, where a doubled quote stands for one and a lone one
+        ' ends the string too early; any other text stands as it is.
         Private Shared Function Evaluate(text As String) As String
             text = If(text, "").Trim()
-            If text.Length >= 2 AndAlso (text(0) = "'"c OrElse text(0) = """"c) AndAlso text(text.Length - 1) = text(0) Then Return text.Substring(1, text.Length - 2)
+            If text.Length >= 2 AndAlso (text(0) = "'"c OrElse text(0) = """"c) AndAlso text(text.Length - 1) = text(0) Then
+                Dim quote = text(0), content = text.Substring(1, text.Length - 2)
+                If content.Replace(quote & quote, "").Contains(quote) Then Throw New FormatException("The remaining text does not appear to be part of the formula: " & text)
+                Return content.Replace(quote & quote, quote)
+            End If
             Return text
         End Function
 

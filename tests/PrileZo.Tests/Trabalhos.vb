@@ -113,6 +113,71 @@ Public Class Trabalhos
     End Sub
 
     <Fact>
+    Public Sub EmpresaComApostrofoESemComplemento_AJanelaAbreEOTicketMostraONome()
+        ambiente.Executa("UPDATE sydetor_Parametros SET nome = @p0, complemento = NULL", "D'Avila Ltda")
+        Try
+            Using janela = AbreJanela("PDF")
+                janela.opcTela.Checked = True
+                Dim vistas = Janelas(Sub() janela.btnTestaImpr.PerformClick())
+                Assert.StartsWith("D'AVILA LTDA", Assert.Single(vistas))
+                Assert.Contains("LIC-123", vistas(0))
+            End Using
+        Finally
+            ambiente.Executa("UPDATE sydetor_Parametros SET nome = @p0, complemento = @p1", "Acme Ltda", "sala 2")
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub PararDuranteAImpressao_ABuscaNaoVolta()
+        ambiente.Executa("INSERT INTO sydetor_Entradas (id_entrada, imprimir) VALUES (@p0, 1)", 13)
+        Using janela = AbreJanela("PDF"), parar As New Timer With {.Interval = 100}
+            janela.opcTela.Checked = True
+            ' The click is raised while the ticket shows, in the middle of the pass; PerformClick
+            ' ignores it while the report window holds the main window disabled.
+            AddHandler parar.Tick, Sub()
+                                       If Application.OpenForms.OfType(Of ShowReport)().Any(Function(f) f.Visible) Then
+                                           parar.Stop()
+                                           GetType(Button).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(janela.btnPararImpressao, {EventArgs.Empty})
+                                       End If
+                                   End Sub
+            parar.Start()
+            Janelas(Sub()
+                        janela.btnIniciarImpressao.PerformClick()
+                        Espera(Function() janela.lstPendentes.Items.Count = 0 AndAlso CLng(ambiente.Executa("SELECT imprimir FROM sydetor_Entradas WHERE id_entrada = @p0", 13)) = 0, 30)
+                    End Sub)
+            Assert.True(janela.panConfiguracao.Visible)
+            Assert.False(janela.BuscaImpressao.Enabled)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub BancoCaiDuranteAImpressao_MostraOErroESegueBuscando()
+        ambiente.Executa("INSERT INTO sydetor_Entradas (id_entrada, imprimir) VALUES (@p0, 1), (@p1, 1)", 15, 16)
+        Try
+            Using janela = AbreJanela("PDF"), cair As New Timer With {.Interval = 100}
+                janela.opcTela.Checked = True
+                AddHandler cair.Tick, Sub()
+                                          If Application.OpenForms.OfType(Of ShowReport)().Any(Function(f) f.Visible) Then
+                                              cair.Stop()
+                                              ambiente.Para()
+                                          End If
+                                      End Sub
+                cair.Start()
+                Dim vistas = Janelas(Sub(vistos)
+                                         janela.btnIniciarImpressao.PerformClick()
+                                         Espera(Function() vistos.Count >= 3, 90)
+                                     End Sub)
+                Assert.True(janela.BuscaImpressao.Enabled)
+                Assert.Equal(Cursors.Default, janela.Cursor)
+                janela.btnPararImpressao.PerformClick()
+            End Using
+        Finally
+            ambiente.Inicia()
+        End Try
+        ambiente.Executa("DELETE FROM sydetor_Entradas WHERE id_entrada IN (@p0, @p1)", 15, 16)
+    End Sub
+
+    <Fact>
     Public Sub SemBanco_AJanelaAbreEABuscaMostraOErro()
         ambiente.Executa("INSERT INTO sydetor_Entradas (id_entrada, imprimir) VALUES (@p0, 1)", 11)
         ambiente.Para()
