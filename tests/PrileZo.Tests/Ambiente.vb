@@ -73,6 +73,19 @@ Public Module Tela
         Return vistas
     End Function
 
+    ' Runs acao once, at the first tick that finds a report window shown.
+    Public Function AoAbrirORelatorio(acao As Action) As Timer
+        Dim relogio As New Timer With {.Interval = 100}
+        AddHandler relogio.Tick, Sub()
+                                     If Application.OpenForms.OfType(Of ShowReport)().Any(Function(f) f.Visible) Then
+                                         relogio.Stop()
+                                         acao()
+                                     End If
+                                 End Sub
+        relogio.Start()
+        Return relogio
+    End Function
+
     Public Function Espera(condicao As Func(Of Boolean), segundos As Integer) As Boolean
         Dim limite = DateTime.Now.AddSeconds(segundos)
         While Not condicao() AndAlso DateTime.Now < limite

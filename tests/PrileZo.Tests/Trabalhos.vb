@@ -130,17 +130,10 @@ Public Class Trabalhos
     <Fact>
     Public Sub PararDuranteAImpressao_ABuscaNaoVolta()
         ambiente.Executa("INSERT INTO sydetor_Entradas (id_entrada, imprimir) VALUES (@p0, 1)", 13)
-        Using janela = AbreJanela("PDF"), parar As New Timer With {.Interval = 100}
+        ' The click is raised while the ticket shows, in the middle of the pass; PerformClick
+        ' ignores it while the report window holds the main window disabled.
+        Using janela = AbreJanela("PDF"), parar = AoAbrirORelatorio(Sub() GetType(Button).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(janela.btnPararImpressao, {EventArgs.Empty}))
             janela.opcTela.Checked = True
-            ' The click is raised while the ticket shows, in the middle of the pass; PerformClick
-            ' ignores it while the report window holds the main window disabled.
-            AddHandler parar.Tick, Sub()
-                                       If Application.OpenForms.OfType(Of ShowReport)().Any(Function(f) f.Visible) Then
-                                           parar.Stop()
-                                           GetType(Button).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(janela.btnPararImpressao, {EventArgs.Empty})
-                                       End If
-                                   End Sub
-            parar.Start()
             Janelas(Sub()
                         janela.btnIniciarImpressao.PerformClick()
                         Espera(Function() janela.lstPendentes.Items.Count = 0 AndAlso CLng(ambiente.Executa("SELECT imprimir FROM sydetor_Entradas WHERE id_entrada = @p0", 13)) = 0, 30)
@@ -154,15 +147,8 @@ Public Class Trabalhos
     Public Sub BancoCaiDuranteAImpressao_MostraOErroESegueBuscando()
         ambiente.Executa("INSERT INTO sydetor_Entradas (id_entrada, imprimir) VALUES (@p0, 1), (@p1, 1)", 15, 16)
         Try
-            Using janela = AbreJanela("PDF"), cair As New Timer With {.Interval = 100}
+            Using janela = AbreJanela("PDF"), cair = AoAbrirORelatorio(AddressOf ambiente.Para)
                 janela.opcTela.Checked = True
-                AddHandler cair.Tick, Sub()
-                                          If Application.OpenForms.OfType(Of ShowReport)().Any(Function(f) f.Visible) Then
-                                              cair.Stop()
-                                              ambiente.Para()
-                                          End If
-                                      End Sub
-                cair.Start()
                 Dim vistas = Janelas(Sub(vistos)
                                          janela.btnIniciarImpressao.PerformClick()
                                          Espera(Function() vistos.Count >= 3, 90)
