@@ -5,17 +5,16 @@ Public Class ShowReport
     Private cryRpt As ReportDocument
     Private cryReport As ReportDocument
     Private reportPath As String
-    Private Sub Impressao_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub ShowReport_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ConfigureCrystalReports()
         ' Only "Impressora" prints and closes the window. Any other destination leaves the report
         ' shown in the viewer.
         Select Case cryDestino
             Case "Impressora"
                 Try
-                    Dim report As ReportDocument = cryRpt
                     ' Start and end page 0 print every page. Collation is off.
-                    report.PrintToPrinter(cryCopias, False, 0, 0)
-                    report.Dispose()
+                    cryRpt.PrintToPrinter(cryCopias, False, 0, 0)
+                    cryRpt.Dispose()
                 Catch ex As Exception
                     MsgBox(ex.Message)
                 End Try
@@ -27,7 +26,6 @@ Public Class ShowReport
         cryRpt = New ReportDocument
         Dim tables As CrystalDecisions.CrystalReports.Engine.Tables
         Dim table As CrystalDecisions.CrystalReports.Engine.Table
-        Dim tableLogOnInfos As New CrystalDecisions.Shared.TableLogOnInfos
         Dim tableLogOnInfo As New CrystalDecisions.Shared.TableLogOnInfo
         Dim connectionInfo As New CrystalDecisions.Shared.ConnectionInfo
         reportPath = "Relatorios\" & cryRelatorio
@@ -50,8 +48,6 @@ Public Class ShowReport
         ' The logon is applied to every table in the layout, so each table reads from the same
         ' server and database.
         For Each table In tables
-            Dim tableName As String = table.Name
-
             tableLogOnInfo = table.LogOnInfo
             tableLogOnInfo.ConnectionInfo = connectionInfo
             table.ApplyLogOnInfo(tableLogOnInfo)

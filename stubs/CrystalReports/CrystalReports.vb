@@ -27,10 +27,6 @@ Namespace CrystalDecisions.Shared
     Public Class TableLogOnInfo
         Public Property ConnectionInfo As New ConnectionInfo
     End Class
-
-    Public Class TableLogOnInfos
-        Inherits List(Of TableLogOnInfo)
-    End Class
 End Namespace
 
 Namespace CrystalDecisions.CrystalReports.Engine
