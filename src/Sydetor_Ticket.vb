@@ -14,10 +14,8 @@ Public Class Sydetor_Ticket
 
     Private Sub Sydetor_Ticket_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
         Me.lblImpressora.Text = ""
-        Dim str As String = ""
 
-        str = "Data Source=sqlserver.example,10433;Initial Catalog=tickets_Sydetor;Persist Security Info=True;User ID=" & ConfigurationManager.AppSettings("Usuario") & ";Password=" & ConfigurationManager.AppSettings("Senha")
-        connSQL = str
+        connSQL = "Data Source=sqlserver.example,10433;Initial Catalog=tickets_Sydetor;Persist Security Info=True;User ID=" & ConfigurationManager.AppSettings("Usuario") & ";Password=" & ConfigurationManager.AppSettings("Senha")
 
         ' Both panels fill the form, and only their Visible flags decide which one shows.
         Me.panConfiguracao.Dock = DockStyle.Fill
