@@ -183,8 +183,8 @@ Public Class Sydetor_Ticket
         ' Each pending ticket prints two copies; the test ticket prints one.
         cryCopias = 2
 
-        For xx As Integer = 0 To Me.lstPendentes.Items.Count - 1
-            Me.lstPendentes.SelectedIndex = xx
+        For indice As Integer = 0 To Me.lstPendentes.Items.Count - 1
+            Me.lstPendentes.SelectedIndex = indice
             cmdSql = Me.lstPendentes.SelectedItem
             ' Each item reads "(R)-id" or "(P)-id", so character 2 is the type and the id starts
             ' at character 5; "(R)-123" gives "R" and 123.
@@ -344,10 +344,10 @@ Public Class Sydetor_Ticket
                 conn_Sql.Open()
             End If
 
-            Dim Comando_Sql As System.Data.Common.DbDataAdapter
+            Dim Adaptador_Sql As System.Data.Common.DbDataAdapter
 
-            Comando_Sql = New System.Data.SqlClient.SqlDataAdapter(cmdSQL, conn_Sql)
-            Comando_Sql.Fill(ret)
+            Adaptador_Sql = New System.Data.SqlClient.SqlDataAdapter(cmdSQL, conn_Sql)
+            Adaptador_Sql.Fill(ret)
 
             conn_Sql.Close()
         Catch ex As Exception
@@ -359,9 +359,9 @@ Public Class Sydetor_Ticket
         Return ret
     End Function
 
-    Private Function Busca_Ultimo(conn_Str As SqlConnection, Tabela As String, Id_Registro As String, Optional Filtro As String = "") As Integer
+    Private Function Busca_Ultimo(conn_Sql As SqlConnection, Tabela As String, Id_Registro As String, Optional Filtro As String = "") As Integer
         Dim ret As Integer = 0
-        Dim v As DataSet
+        Dim ds As DataSet
         Dim cmdSql As String
 
         ' Table, column and filter are inserted as raw SQL text.
@@ -372,11 +372,11 @@ Public Class Sydetor_Ticket
             cmdSql = cmdSql & " WHERE " & Filtro
         End If
 
-        v = Monta_Query(conn_Str, cmdSql)
+        ds = Monta_Query(conn_Sql, cmdSql)
         If ERRO = "" Then
-            If v.Tables.Count > 0 Then
-                If v.Tables(0).Rows.Count > 0 Then
-                    For Each dr As DataRow In v.Tables(0).Rows
+            If ds.Tables.Count > 0 Then
+                If ds.Tables(0).Rows.Count > 0 Then
+                    For Each dr As DataRow In ds.Tables(0).Rows
                         ' The result is 0 when there are no rows, when MAX is NULL on an empty
                         ' table, or when the query fails.
                         If dr.IsNull("Ultimo") Then
@@ -391,7 +391,7 @@ Public Class Sydetor_Ticket
         Return ret
     End Function
 
-    Private Sub GRAVA_LOG(conn_Str As SqlConnection, Empresa_ID As Integer, Tabela As String, Campo As String, Operacao As String, id_Link As Integer, Cod_Usuario As Integer, Optional Descricao As String = "")
+    Private Sub GRAVA_LOG(conn_Sql As SqlConnection, Empresa_ID As Integer, Tabela As String, Campo As String, Operacao As String, id_Link As Integer, Cod_Usuario As Integer, Optional Descricao As String = "")
         Dim cmdSql As String
 
         If Not (IsNumeric(id_Link)) Then
@@ -410,7 +410,7 @@ Public Class Sydetor_Ticket
         cmdSql = cmdSql & Cod_Usuario & ", "
         cmdSql = cmdSql & id_Link & ", "
         cmdSql = cmdSql & "'" & Replace(Mid(Descricao, 1, 30), "'", "''") & "') "
-        Executa_SQL(conn_Str, cmdSql)
+        Executa_SQL(conn_Sql, cmdSql)
     End Sub
 
     Private Function Monta_data_sql(sData As String) As String
