@@ -149,10 +149,10 @@ Public Class Trabalhos
         Try
             Using janela = AbreJanela("PDF"), cair = AoAbrirORelatorio(AddressOf ambiente.Para)
                 janela.opcTela.Checked = True
-                Dim vistas = Janelas(Sub(vistos)
-                                         janela.btnIniciarImpressao.PerformClick()
-                                         Espera(Function() vistos.Count >= 3, 90)
-                                     End Sub)
+                Janelas(Sub(vistos)
+                            janela.btnIniciarImpressao.PerformClick()
+                            Espera(Function() vistos.Count >= 3, 90)
+                        End Sub)
                 Assert.True(janela.BuscaImpressao.Enabled)
                 Assert.Equal(Cursors.Default, janela.Cursor)
                 janela.btnPararImpressao.PerformClick()
